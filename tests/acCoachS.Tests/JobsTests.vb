@@ -121,16 +121,16 @@ Public Class JobsTests
 
     <Fact>
     Public Sub OpenTrack_ShowsItsLapsWithCountRowClassesAndValidity()
-        AddTrack("ks_barcelona")
+        AddTrack("spa")
         AddTrack("monza")
-        AddLap("ks_barcelona", "2026-12-01", "carA", "1:40", "Yes")
-        AddLap("ks_barcelona", "2026-12-02", "carB", "1:41", "No")
-        AddLap("ks_barcelona", "2026-12-03", "carC", "1:42", "Yes")
-        Sql("DELETE FROM ks_barcelona WHERE ac_car = 'carC'")
+        AddLap("spa", "2026-12-01", "carA", "1:40", "Yes")
+        AddLap("spa", "2026-12-02", "carB", "1:41", "No")
+        AddLap("spa", "2026-12-03", "carC", "1:42", "Yes")
+        Sql("DELETE FROM spa WHERE ac_car = 'carC'")
         Open()
-        Navigate("ks_barcelona")
+        Navigate("spa")
         Dim html As String = Page()
-        Assert.Contains("<td>ks_barcelona </td><td>Laps Count ( 3 )</td>", html)
+        Assert.Contains("<td>spa </td><td>Laps Count ( 3 )</td>", html)
         Assert.Contains("<td class=""tg-nrix"">2026-12-01</td><td class=""tg-nrix"">carA</td><td class=""tg-nrix"">Race</td><td class=""tg-nrix"">1:40</td><td class=""tg-nrix"">1:39</td><td class=""tg-nrix"">1:38</td><td class=""tg-nrixy"">Yes</td></tr>", html)
         Assert.Contains("<td class=""tg-nrixe"">carB</td>", html)
         Assert.Contains("<td class=""tg-nrixen"">No</td></tr>", html)
@@ -147,7 +147,8 @@ Public Class JobsTests
         AddLap("ks_barcelona", "2026-12-03", "carC", "1:45", "Yes")
         Open()
         Dim steps As New List(Of String)
-        For Each box As String In {"", "Desc_Chk", "Date_Chk", "Date_Chk", "Desc_Chk", "Asc_Chk"}
+        ' Each box is clicked off and on again, so every branch of the four handlers runs once.
+        For Each box As String In {"", "Asc_Chk", "Asc_Chk", "Desc_Chk", "Desc_Chk", "BestTime_Chk", "BestTime_Chk", "Date_Chk", "Date_Chk"}
             If box <> "" Then Raise(box, "OnClick")
             Assert.NotEqual(Ctl("Asc_Chk").Checked, Ctl("Desc_Chk").Checked)
             Assert.NotEqual(Ctl("BestTime_Chk").Checked, Ctl("Date_Chk").Checked)
@@ -155,7 +156,7 @@ Public Class JobsTests
             steps.Add(Cars())
             Raise("Home_Pik", "OnClick")
         Next
-        Assert.Equal({"carB,carC,carA", "carA,carC,carB", "carC,carB,carA", "carA,carC,carB", "carB,carC,carA", "carA,carC,carB"}, steps)
+        Assert.Equal({"carB,carC,carA", "carA,carC,carB", "carB,carC,carA", "carA,carC,carB", "carB,carC,carA", "carA,carB,carC", "carB,carC,carA", "carA,carB,carC", "carB,carC,carA"}, steps)
     End Sub
 
     <Fact>
