@@ -1,4 +1,3 @@
-Imports System.Text.RegularExpressions
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
@@ -26,6 +25,7 @@ Public Class JobsTests
         Next
         Directory.CreateDirectory(Path.Combine(Folder, "AcData"))
         File.Delete(Path.Combine(Folder, "AcData", "acCoachDB.db"))
+        File.Delete(Path.Combine(Folder, "errorFile.log"))
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
