@@ -20,50 +20,52 @@ Public Class Main_Frm
 
 
             Body_Txt.Text = ""
-            Dim sqlite_connAcData As New SQLiteConnection("Data Source=" & Dir_DB & ";Version=3;")
-            sqlite_connAcData.Open()
-            Dim command As String
-            command = "SELECT name FROM sqlite_master WHERE type = 'table' ORDER BY 1"
-            Dim SQLResults As SQLiteDataReader = New SQLiteCommand(command, sqlite_connAcData).ExecuteReader
-            Dim TdCount As Integer = 0
+            Using sqlite_connAcData As New SQLiteConnection("Data Source=" & Dir_DB & ";Version=3;")
+                sqlite_connAcData.Open()
+                Dim command As String
+                command = "SELECT name FROM sqlite_master WHERE type = 'table' ORDER BY 1"
+                Using sqlCommand As New SQLiteCommand(command, sqlite_connAcData), SQLResults As SQLiteDataReader = sqlCommand.ExecuteReader
+                    Dim TdCount As Integer = 0
 
-            Dim StartTR As String = ""
-            Dim TrackImgName As String = ""
-            Do While SQLResults.Read
+                    Dim StartTR As String = ""
+                    Dim TrackImgName As String = ""
+                    Do While SQLResults.Read
 
-                TrackImgName = CStr(SQLResults.Item("name"))
-                ' Table names use "___" where the image folder has a subfolder, so
-                ' "ks_track___layout" looks for "Tracks_data\ks_track\layout\map.png".
-                TrackImgName = Replace(TrackImgName, "___", "\")
-                ' Only sqlite_sequence, the table SQLite keeps for AUTOINCREMENT counters, is left
-                ' out of the gallery; every other table counts as a track.
-                If SQLResults.Item("name") <> "sqlite_sequence" Then
-                    TdCount += 1
-                    ' A row break is written after every fourth cell: counts 1, 2, 3, 4 close the
-                    ' row, then the count restarts from 0.
-                    If TdCount = 4 Then
-                        StartTR = "</tr><tr>"
-                        TdCount = 0
-                    End If
-                    ' With no map for the track, the image path becomes "map.png" directly inside
-                    ' Tracks_data.
-                    If Not File.Exists(PicTrackURL & TrackImgName & "\map.png") Then
-                        TrackImgName = ""
-                    End If
+                        TrackImgName = CStr(SQLResults.Item("name"))
+                        ' Table names use "___" where the image folder has a subfolder, so
+                        ' "ks_track___layout" looks for "Tracks_data\ks_track\layout\map.png".
+                        TrackImgName = Replace(TrackImgName, "___", "\")
+                        ' Only sqlite_sequence, the table SQLite keeps for AUTOINCREMENT counters, is left
+                        ' out of the gallery; every other table counts as a track.
+                        If SQLResults.Item("name") <> "sqlite_sequence" Then
+                            TdCount += 1
+                            ' A row break is written after every fourth cell: counts 1, 2, 3, 4 close the
+                            ' row, then the count restarts from 0.
+                            If TdCount = 4 Then
+                                StartTR = "</tr><tr>"
+                                TdCount = 0
+                            End If
+                            ' With no map for the track, the image path becomes "map.png" directly inside
+                            ' Tracks_data.
+                            If Not File.Exists(PicTrackURL & TrackImgName & "\map.png") Then
+                                TrackImgName = ""
+                            End If
 
-                    ' The link holds the raw table name, so a click navigates to "about:<name>",
-                    ' which Wbrows_Wb_DocumentCompleted reads back as the table to show.
-                    Body_Txt.AppendText("<td><div class=" & Chr(34) & "polaroid" & Chr(34) & "><img src=" & Chr(34) & PicTrackURL & TrackImgName & "\map.png" & Chr(34) & "><div class=" & Chr(34) & "container" & Chr(34) & "><p><a href=" & Chr(34) & SQLResults.Item("name") & Chr(34) & ">" & SQLResults.Item("name") & "</a></p></div></td></div>" & StartTR & vbNewLine)
-                End If
-                ' Cleared on every row so the row break is written only once.
-                StartTR = ""
-            Loop
-            ' Setting DocumentText loads the page as about:blank, which the DocumentCompleted
-            ' handler ignores, so this does not reload the gallery.
-            Wbrows_Wb.DocumentText = Header_index_Txt.Text & vbNewLine & Body_Txt.Text & vbNewLine & Footer_index_Txt.Text
-            Dim doc As HtmlDocument = Wbrows_Wb.Document
+                            ' The link holds the raw table name, so a click navigates to "about:<name>",
+                            ' which Wbrows_Wb_DocumentCompleted reads back as the table to show.
+                            Body_Txt.AppendText("<td><div class=" & Chr(34) & "polaroid" & Chr(34) & "><img src=" & Chr(34) & PicTrackURL & TrackImgName & "\map.png" & Chr(34) & "><div class=" & Chr(34) & "container" & Chr(34) & "><p><a href=" & Chr(34) & SQLResults.Item("name") & Chr(34) & ">" & SQLResults.Item("name") & "</a></p></div></td></div>" & StartTR & vbNewLine)
+                        End If
+                        ' Cleared on every row so the row break is written only once.
+                        StartTR = ""
+                    Loop
+                End Using
+                ' Setting DocumentText loads the page as about:blank, which the DocumentCompleted
+                ' handler ignores, so this does not reload the gallery.
+                Wbrows_Wb.DocumentText = Header_index_Txt.Text & vbNewLine & Body_Txt.Text & vbNewLine & Footer_index_Txt.Text
+                Dim doc As HtmlDocument = Wbrows_Wb.Document
 
-            sqlite_connAcData.Close()
+                sqlite_connAcData.Close()
+            End Using
         Catch ex As Exception
             AlertERROR("ChargeTable", ex.Message)
         End Try
@@ -71,48 +73,53 @@ Public Class Main_Frm
     Private Sub ReadDataBase(data_db As String)
         Try
             Body_Txt.Text = ""
-            Dim sqlite_connAcData As New SQLiteConnection("Data Source=" & Dir_DB & ";Version=3;")
-            sqlite_connAcData.Open()
-            ' The table name is quoted as an SQLite identifier with inner quotes doubled. RowsSel
-            ' and AscDes go in unquoted, so they must only hold the values set by the check box
-            ' handlers.
-            Dim command As String = "select * from """ & Replace(data_db, """", """""") & """ order by " & RowsSel & " " & AscDes & ""
+            Using sqlite_connAcData As New SQLiteConnection("Data Source=" & Dir_DB & ";Version=3;")
+                sqlite_connAcData.Open()
+                ' The table name is quoted as an SQLite identifier with inner quotes doubled. RowsSel
+                ' and AscDes go in unquoted, so they must only hold the values set by the check box
+                ' handlers.
+                Dim command As String = "select * from """ & Replace(data_db, """", """""") & """ order by " & RowsSel & " " & AscDes & ""
 
-            Dim SQLResults As SQLiteDataReader = New SQLiteCommand(command, sqlite_connAcData).ExecuteReader
-            Dim dir_class As String = "nrixe"
-            Dim dir_back As String = "y"
-            Do While SQLResults.Read
-                ' Rows alternate between "nrix" and "nrixe"; the first row gets "nrix".
-                If dir_class = "nrix" Then
-                    dir_class = "nrixe"
-                Else
-                    dir_class = "nrix"
-                End If
-                ' Only the exact text "Yes" counts as valid; the validity cell gets class
-                ' "tg-nrixy" or "tg-nrixn" (or the "nrixe" forms).
-                If SQLResults.Item("ac_validetracks") = "Yes" Then
-                    dir_back = "y"
-                Else
-                    dir_back = "n"
-                End If
-                Body_Txt.AppendText("<td class=" & Chr(34) & "tg-" & dir_class & Chr(34) & ">" & SQLResults.Item("ac_date") & "</td><td class=" & Chr(34) & "tg-" & dir_class & Chr(34) & ">" & SQLResults.Item("ac_car") & "</td><td class=" & Chr(34) & "tg-" & dir_class & Chr(34) & ">" & SQLResults.Item("ac_session") & "</td><td class=" & Chr(34) & "tg-" & dir_class & Chr(34) & ">" & SQLResults.Item("ac_lasttime") & "</td><td class=" & Chr(34) & "tg-" & dir_class & Chr(34) & ">" & SQLResults.Item("ac_besttime") & "</td><td class=" & Chr(34) & "tg-" & dir_class & Chr(34) & ">" & SQLResults.Item("ac_ibesttime") & "</td><td class=" & Chr(34) & "tg-" & dir_class & dir_back & Chr(34) & ">" & SQLResults.Item("ac_validetracks") & "</td></tr>" & vbNewLine)
-            Loop
+                Using sqlCommand1 As New SQLiteCommand(command, sqlite_connAcData), SQLResults As SQLiteDataReader = sqlCommand1.ExecuteReader
+                    Dim dir_class As String = "nrixe"
+                    Dim dir_back As String = "y"
+                    Do While SQLResults.Read
+                        ' Rows alternate between "nrix" and "nrixe"; the first row gets "nrix".
+                        If dir_class = "nrix" Then
+                            dir_class = "nrixe"
+                        Else
+                            dir_class = "nrix"
+                        End If
+                        ' Only the exact text "Yes" counts as valid; the validity cell gets class
+                        ' "tg-nrixy" or "tg-nrixn" (or the "nrixe" forms).
+                        If SQLResults.Item("ac_validetracks") = "Yes" Then
+                            dir_back = "y"
+                        Else
+                            dir_back = "n"
+                        End If
+                        Body_Txt.AppendText("<td class=" & Chr(34) & "tg-" & dir_class & Chr(34) & ">" & SQLResults.Item("ac_date") & "</td><td class=" & Chr(34) & "tg-" & dir_class & Chr(34) & ">" & SQLResults.Item("ac_car") & "</td><td class=" & Chr(34) & "tg-" & dir_class & Chr(34) & ">" & SQLResults.Item("ac_session") & "</td><td class=" & Chr(34) & "tg-" & dir_class & Chr(34) & ">" & SQLResults.Item("ac_lasttime") & "</td><td class=" & Chr(34) & "tg-" & dir_class & Chr(34) & ">" & SQLResults.Item("ac_besttime") & "</td><td class=" & Chr(34) & "tg-" & dir_class & Chr(34) & ">" & SQLResults.Item("ac_ibesttime") & "</td><td class=" & Chr(34) & "tg-" & dir_class & dir_back & Chr(34) & ">" & SQLResults.Item("ac_validetracks") & "</td></tr>" & vbNewLine)
+                    Loop
+                End Using
 
-            ' The count is the table's last AUTOINCREMENT value, not the number of rows read. It
-            ' is looked up by tel_track_lbl.Text, so callers set that first.
-            Dim command2 As String = "select * from sqlite_sequence WHERE name=@name"
-            Dim sqlCommand2 As New SQLiteCommand(command2, sqlite_connAcData)
-            sqlCommand2.Parameters.AddWithValue("@name", tel_track_lbl.Text)
-            Dim SQLResults2 As SQLiteDataReader = sqlCommand2.ExecuteReader
-            ' With no matching row, LapsCount keeps the value from the track shown before.
-            Do While SQLResults2.Read
-                LapsCount = SQLResults2.Item("seq")
-            Loop
+                ' The count is the table's last AUTOINCREMENT value, not the number of rows read. It
+                ' is looked up by tel_track_lbl.Text, so callers set that first.
+                Dim command2 As String = "select * from sqlite_sequence WHERE name=@name"
+                Using sqlCommand2 As New SQLiteCommand(command2, sqlite_connAcData)
+                    sqlCommand2.Parameters.AddWithValue("@name", tel_track_lbl.Text)
+                    Using SQLResults2 As SQLiteDataReader = sqlCommand2.ExecuteReader
+                        ' With no matching row, LapsCount stays empty.
+                        LapsCount = ""
+                        Do While SQLResults2.Read
+                            LapsCount = SQLResults2.Item("seq")
+                        Loop
+                    End Using
+                End Using
 
-            Wbrows_Wb.DocumentText = Header_stats_a_Txt.Text & "<td>" & tel_track_lbl.Text & " </td><td>Laps Count ( " & LapsCount & " )</td>" & Header_stats_b_Txt.Text & vbNewLine & Body_Txt.Text & vbNewLine & Footer_stats_Txt.Text
-            Dim doc1 As HtmlDocument = Wbrows_Wb.Document
+                Wbrows_Wb.DocumentText = Header_stats_a_Txt.Text & "<td>" & tel_track_lbl.Text & " </td><td>Laps Count ( " & LapsCount & " )</td>" & Header_stats_b_Txt.Text & vbNewLine & Body_Txt.Text & vbNewLine & Footer_stats_Txt.Text
+                Dim doc1 As HtmlDocument = Wbrows_Wb.Document
 
-            sqlite_connAcData.Close()
+                sqlite_connAcData.Close()
+            End Using
         Catch ex As Exception
             AlertERROR("ReadDataBase", ex.Message)
         End Try
@@ -120,29 +127,25 @@ Public Class Main_Frm
 
     Private Sub ChargeScript()
         Try
-            'Header a.
-            Dim header_stats_a As New StreamReader(Application.StartupPath & "\html\header_stats_a.html")
-            'Header b.
-            Dim header_stats_b As New StreamReader(Application.StartupPath & "\html\header_stats_b.html")
-            'Footer.
-            Dim footer_stats As New StreamReader(Application.StartupPath & "\html\footer_stats.html")
-            'Header_index.
-            Dim header_index As New StreamReader(Application.StartupPath & "\html\header_index.html")
-            'Footer_index.
-            Dim footer_index As New StreamReader(Application.StartupPath & "\html\footer_index.html")
+            Using header_stats_a As New StreamReader(Application.StartupPath & "\html\header_stats_a.html"), 'Header a.
+                header_stats_b As New StreamReader(Application.StartupPath & "\html\header_stats_b.html"), 'Header b.
+                footer_stats As New StreamReader(Application.StartupPath & "\html\footer_stats.html"), 'Footer.
+                header_index As New StreamReader(Application.StartupPath & "\html\header_index.html"), 'Header_index.
+                footer_index As New StreamReader(Application.StartupPath & "\html\footer_index.html") 'Footer_index.
 
-            Header_stats_a_Txt.Text = header_stats_a.ReadToEnd
-            Header_stats_b_Txt.Text = header_stats_b.ReadToEnd
-            Footer_stats_Txt.Text = footer_stats.ReadToEnd
+                Header_stats_a_Txt.Text = header_stats_a.ReadToEnd
+                Header_stats_b_Txt.Text = header_stats_b.ReadToEnd
+                Footer_stats_Txt.Text = footer_stats.ReadToEnd
 
-            Header_index_Txt.Text = header_index.ReadToEnd
-            Footer_index_Txt.Text = footer_index.ReadToEnd
+                Header_index_Txt.Text = header_index.ReadToEnd
+                Footer_index_Txt.Text = footer_index.ReadToEnd
 
-            header_stats_a.Close()
-            header_stats_b.Close()
-            footer_stats.Close()
-            header_index.Close()
-            footer_index.Close()
+                header_stats_a.Close()
+                header_stats_b.Close()
+                footer_stats.Close()
+                header_index.Close()
+                footer_index.Close()
+            End Using
 
 
         Catch ex As Exception
