@@ -30,7 +30,6 @@ Public Class JobsTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If Frm IsNot Nothing Then Frm.Dispose()
-        SQLiteConnection.ClearAllPools()
         For Each target As String In Created
             If Directory.Exists(target) Then Directory.Delete(target, True) Else File.Delete(target)
         Next
