@@ -284,28 +284,27 @@ Public Class Main_Frm
         ReadDataBase(tel_track_lbl.Text)
     End Sub
     ''' <summary>
-    ''' Appends to errorFile.log, created if absent, and returns numERROR unchanged. The message box
+    ''' Appends to errorFile.log, created if absent, and returns sectionERROR unchanged. The message box
     ''' only shows when DebugAPP is 1.
     ''' </summary>
-    Public Function AlertERROR(numERROR As String, NotifERROR As String) As String
-        Dim RetEntr As String = numERROR
+    Public Function AlertERROR(sectionERROR As String, NotifERROR As String) As String
         'Debug constante.
-        Dim tDebug As String = "Error! The program will continue: " & numERROR
+        Dim tDebug As String = "Error! The program will continue: " & sectionERROR
         'File_Write sub rutine.
-        Dim Pdpp As StreamWriter
+        Dim LogFile As StreamWriter
         'Write Log file.
-        Pdpp = File.AppendText(FolderApp & "\errorFile.log")
-        Pdpp.Write("----------------------------------------------------------------------------------")
-        Pdpp.WriteLine()
-        Pdpp.Write("Date: [ " & Date.Now() & " ] | acCoachS - Main_Frm")
-        Pdpp.WriteLine()
-        Pdpp.Write("Error section [ " & numERROR & " ]")
-        Pdpp.WriteLine()
-        Pdpp.Write("Error message:" & vbNewLine & NotifERROR)
-        Pdpp.WriteLine()
-        Pdpp.Write("----------------------------------------------------------------------------------")
-        Pdpp.WriteLine()
-        Pdpp.Close()
+        LogFile = File.AppendText(FolderApp & "\errorFile.log")
+        LogFile.Write("----------------------------------------------------------------------------------")
+        LogFile.WriteLine()
+        LogFile.Write("Date: [ " & Date.Now() & " ] | acCoachS - Main_Frm")
+        LogFile.WriteLine()
+        LogFile.Write("Error section [ " & sectionERROR & " ]")
+        LogFile.WriteLine()
+        LogFile.Write("Error message:" & vbNewLine & NotifERROR)
+        LogFile.WriteLine()
+        LogFile.Write("----------------------------------------------------------------------------------")
+        LogFile.WriteLine()
+        LogFile.Close()
         'End File_Write sub routine.
 
         'Show Debug message.
@@ -313,6 +312,6 @@ Public Class Main_Frm
             'Max Value = 254 Char.
             MessageBox.Show(tDebug, "acCoach", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
-        Return RetEntr
+        Return sectionERROR
     End Function
 End Class
