@@ -62,7 +62,6 @@ Public Class Main_Frm
                 ' Setting DocumentText loads the page as about:blank, which the DocumentCompleted
                 ' handler ignores, so this does not reload the gallery.
                 Wbrows_Wb.DocumentText = Header_index_Txt.Text & vbNewLine & Body_Txt.Text & vbNewLine & Footer_index_Txt.Text
-                Dim doc As HtmlDocument = Wbrows_Wb.Document
 
                 sqlite_connAcData.Close()
             End Using
@@ -116,7 +115,6 @@ Public Class Main_Frm
                 End Using
 
                 Wbrows_Wb.DocumentText = Header_stats_a_Txt.Text & "<td>" & tel_track_lbl.Text & " </td><td>Laps Count ( " & LapsCount & " )</td>" & Header_stats_b_Txt.Text & vbNewLine & Body_Txt.Text & vbNewLine & Footer_stats_Txt.Text
-                Dim doc1 As HtmlDocument = Wbrows_Wb.Document
 
                 sqlite_connAcData.Close()
             End Using
