@@ -80,23 +80,23 @@ Public Class Main_Frm
                 Dim command As String = "select * from """ & Replace(data_db, """", """""") & """ order by " & RowsSel & " " & AscDes & ""
 
                 Using sqlCommand1 As New SQLiteCommand(command, sqlite_connAcData), SQLResults As SQLiteDataReader = sqlCommand1.ExecuteReader
-                    Dim dir_class As String = "nrixe"
-                    Dim dir_back As String = "y"
+                    Dim row_class As String = "nrixe"
+                    Dim valid_suffix As String = "y"
                     Do While SQLResults.Read
                         ' Rows alternate between "nrix" and "nrixe"; the first row gets "nrix".
-                        If dir_class = "nrix" Then
-                            dir_class = "nrixe"
+                        If row_class = "nrix" Then
+                            row_class = "nrixe"
                         Else
-                            dir_class = "nrix"
+                            row_class = "nrix"
                         End If
                         ' Only the exact text "Yes" counts as valid; the validity cell gets class
                         ' "tg-nrixy" or "tg-nrixn" (or the "nrixe" forms).
                         If SQLResults.Item("ac_validetracks") = "Yes" Then
-                            dir_back = "y"
+                            valid_suffix = "y"
                         Else
-                            dir_back = "n"
+                            valid_suffix = "n"
                         End If
-                        Body_Txt.AppendText("<td class=" & Chr(34) & "tg-" & dir_class & Chr(34) & ">" & SQLResults.Item("ac_date") & "</td><td class=" & Chr(34) & "tg-" & dir_class & Chr(34) & ">" & SQLResults.Item("ac_car") & "</td><td class=" & Chr(34) & "tg-" & dir_class & Chr(34) & ">" & SQLResults.Item("ac_session") & "</td><td class=" & Chr(34) & "tg-" & dir_class & Chr(34) & ">" & SQLResults.Item("ac_lasttime") & "</td><td class=" & Chr(34) & "tg-" & dir_class & Chr(34) & ">" & SQLResults.Item("ac_besttime") & "</td><td class=" & Chr(34) & "tg-" & dir_class & Chr(34) & ">" & SQLResults.Item("ac_ibesttime") & "</td><td class=" & Chr(34) & "tg-" & dir_class & dir_back & Chr(34) & ">" & SQLResults.Item("ac_validetracks") & "</td></tr>" & vbNewLine)
+                        Body_Txt.AppendText("<td class=" & Chr(34) & "tg-" & row_class & Chr(34) & ">" & SQLResults.Item("ac_date") & "</td><td class=" & Chr(34) & "tg-" & row_class & Chr(34) & ">" & SQLResults.Item("ac_car") & "</td><td class=" & Chr(34) & "tg-" & row_class & Chr(34) & ">" & SQLResults.Item("ac_session") & "</td><td class=" & Chr(34) & "tg-" & row_class & Chr(34) & ">" & SQLResults.Item("ac_lasttime") & "</td><td class=" & Chr(34) & "tg-" & row_class & Chr(34) & ">" & SQLResults.Item("ac_besttime") & "</td><td class=" & Chr(34) & "tg-" & row_class & Chr(34) & ">" & SQLResults.Item("ac_ibesttime") & "</td><td class=" & Chr(34) & "tg-" & row_class & valid_suffix & Chr(34) & ">" & SQLResults.Item("ac_validetracks") & "</td></tr>" & vbNewLine)
                     Loop
                 End Using
 
