@@ -5,12 +5,12 @@
 ''' folder (Application.StartupPath) is the host's, so the database and templates are laid there and
 ''' removed afterwards.
 ''' </summary>
-Public Class JobsTests
+Public Class Main_FrmTests
     Implements IDisposable
 
     Private ReadOnly Folder As String = Application.StartupPath
     Private ReadOnly Created As New List(Of String)
-    Private ReadOnly Built As String = Path.GetDirectoryName(GetType(JobsTests).Assembly.Location)
+    Private ReadOnly Built As String = Path.GetDirectoryName(GetType(Main_FrmTests).Assembly.Location)
     Private Frm As acCoachS.Main_Frm
 
     Public Sub New()
